@@ -27,6 +27,8 @@ Public Class Costanti
         SETUP_COMPLETATO = 13
         AVVIO_INSTALLAZIONE_GB = 14
         SETUP_SSMS_COMPLETATO = 15
+        AGGIORNA_LOG_SETUP = 16
+        ESEGUI_LOG_SETUP = 17
     End Enum
 
     Public Enum EnumEsitoOperazione
@@ -79,4 +81,10 @@ Public Class Costanti
     Public Const G_MSI_SQLSERVER_BC_86 As String = "SQLServer2005_BC_x86.msi"
     Public Const G_EXE_DATABASEBROWSER As String = "DatabaseBrowserPortable.paf.exe"
     Public Const G_DB_MASTER As String = "master"
+
+    ' Minimi verificati dai controlli del setup.
+    Public Const G_NET_FRAMEWORK_RELEASE_MINIMA As Integer = 528040 ' .Net Framework 4.8
+    Public Const G_RAM_MINIMA_MB As Long = 2048
+    Public Const G_SPAZIO_HD_MINIMO_MB As Long = 4096
+    Public Const G_VELOCITA_CPU_MINIMA_MHZ As Integer = 1400
 End Class

@@ -81,7 +81,7 @@ Public Class DownloadFiles
 
     End Sub
 
-    Public Function ao() As Costanti.EnumEsitoOperazione
+    Public Function DownloadAllFiles() As Costanti.EnumEsitoOperazione
 
         Dim lsFilesToDownloads As New List(Of FileToDownload)
 
@@ -271,7 +271,7 @@ Public Class DownloadFiles
             Next
 
 
-            ao = Costanti.EnumEsitoOperazione.OK
+            DownloadAllFiles = Costanti.EnumEsitoOperazione.OK
 
 
             ' se un file ancora non è stato scaricato lo elimino
@@ -279,7 +279,7 @@ Public Class DownloadFiles
 
                 If item.Value.DownloadInterrotto Or item.Value.FileNonCorretto Then
 
-                    ao = Costanti.EnumEsitoOperazione.KO
+                    DownloadAllFiles = Costanti.EnumEsitoOperazione.KO
 
                     LogService.INSTANCE.Debug(GetCurrentMethod() + " --> ERRORE file '" & item.Value.PathToSave & "' non completamente scaricato.Il file è stato eliminato ")
 
@@ -295,7 +295,7 @@ Public Class DownloadFiles
 
         Catch ex As Exception
             LogService.INSTANCE.Debug(GetCurrentMethod() + " --> ERRORE " & ex.Message & " " & ex.StackTrace)
-            ao = Costanti.EnumEsitoOperazione.KO
+            DownloadAllFiles = Costanti.EnumEsitoOperazione.KO
         End Try
 
     End Function

@@ -99,11 +99,11 @@ Public Class Program
             End If
         End While
 
+        ' The download folder is rebuilt under the installation root found above.
+        GlobalSingleton.Instance.PathDownloads = GetPathConBarraFinale(GlobalSingleton.Instance.PathGbExe) & "Prog\GB_Setup\FilesInstallazione\"
         If Not My.Computer.FileSystem.DirectoryExists(GlobalSingleton.Instance.PathDownloads) Then
             My.Computer.FileSystem.CreateDirectory(GlobalSingleton.Instance.PathDownloads)
         End If
-        ' The download folder is rebuilt under the installation root found above.
-        GlobalSingleton.Instance.PathDownloads = GetPathConBarraFinale(GlobalSingleton.Instance.PathGbExe) & "Prog\GB_Setup\FilesInstallazione\"
 
         Do
             GlobalSingleton.Instance.TipoArchiviDaInstallareScelto = Costanti.EnumTipoArchiviDaInstallare.Non_Impostato

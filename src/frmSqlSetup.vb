@@ -758,7 +758,7 @@ Public Class frmSqlSetup
             argSetup.DatiEventArgs.Reset(Costanti.EnumStepInstallazione.DOWNLOAD_FILES)
             ' A failed download check stops the flow: the state goes back to idle, InstallWorker
             ' is never called, and the user is told to run setup again.
-            If _downloadFiles.ChekDownLoadFile() = Costanti.EnumEsitoOperazione.OK Then
+            If _downloadFiles.DownloadAllFiles() = Costanti.EnumEsitoOperazione.OK Then
                 GlobalSingleton.Instance.EsitiStep.Add(Costanti.EnumStepInstallazione.DOWNLOAD_FILES, Costanti.EnumEsitoOperazione.OK)
                 argSetup.DatiEventArgs.EsitoStep = Costanti.EnumEsitoOperazione.OK
                 SplashFormUpdate(argSetup)
