@@ -511,6 +511,8 @@ Public Class frmAccessSetup
 
                            btnVisLog.Visible = True
                            btnReRun.Visible = True
+                           btnVisLog.Enabled = True
+                           btnReRun.Enabled = True
 
 
                        End Sub)

@@ -174,6 +174,8 @@ Public Class frmSqlSetup
                 Invoke(Sub()
                            btnVisLog.Visible = True
                            btnReRun.Visible = True
+                           btnVisLog.Enabled = True
+                           btnReRun.Enabled = True
                        End Sub)
                 MsgBox("MS SQL Server non installato." & vbCrLf & "Visualizzare il log per dettagli oppure cliccare su 'Re-run Step'.", MsgBoxStyle.Critical, "GalmeTor.GBsetup2.0")
                 LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " --> EXIT Esito KO")

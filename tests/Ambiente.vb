@@ -84,37 +84,74 @@ Friend Module Ambiente
     ''' <summary>
     ''' The text of a message box, Nothing for any other window.
     ''' </summary>
+    ''' <summary>
+    ''' The registry of a Windows machine with the packages the archives need, as README's start
+    ''' sets it, and the Run key.
+    ''' </summary>
+    Public Sub PacchettiPresenti(ByVal registro As RegistroDiProva)
+        registro.Imposta(Registry.ClassesRoot, "Microsoft.ACE.OLEDB.12.0", "", "Microsoft.ACE.OLEDB.12.0")
+        registro.Imposta(Registry.LocalMachine, "SOFTWARE\ODBC\ODBCINST.INI\ODBC Drivers", "SQL Server Native Client 11.0", "Installed")
+        registro.Proteggi(Registry.LocalMachine, "SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
+        Registry.LocalMachine.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run").Close()
+    End Sub
+
+    ''' <summary>
+    ''' Clicks a button after the timer's tick, so a dialog the click opens does not run inside it.
+    ''' </summary>
+    Public Sub Clicca(ByVal pulsante As Button)
+        pulsante.BeginInvoke(New Action(AddressOf pulsante.PerformClick))
+    End Sub
+
     Public Function TestoMessaggio(ByVal finestra As Form) As String
         If finestra.GetType().Name <> "MessageBoxForm" Then Return Nothing
         Return CStr(finestra.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(finestra))
     End Function
 
+    ' One UI thread for every test, as in the program: Mono's WinForms marshals onto the thread
+    ' that first used it.
+    Private ReadOnly _azioniUI As New System.Collections.Concurrent.BlockingCollection(Of Action)
+    Private _threadUI As Thread
+
     ''' <summary>
-    ''' Runs the action on a UI thread, as Program.Main runs, while a timer hands every open window
-    ''' to the test's automation, which answers it. Fails on a window left open past the timeout.
+    ''' Runs the action on the UI thread, as Program.Main runs, while a timer hands every open
+    ''' window to the test's automation, which answers it. Fails on a window left open past the
+    ''' timeout.
     ''' </summary>
     Public Sub EseguiSuThreadUI(ByVal azione As Action, ByVal automazione As Action(Of Form), Optional ByVal secondi As Integer = 120)
+        If _threadUI Is Nothing Then
+            _threadUI = New Thread(Sub()
+                                       SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
+                                       For Each eseguire As Action In _azioniUI.GetConsumingEnumerable()
+                                           eseguire()
+                                       Next
+                                   End Sub) With {.IsBackground = True}
+            _threadUI.SetApartmentState(ApartmentState.STA)
+            _threadUI.Start()
+        End If
         Dim errore As Exception = Nothing
-        Dim thread As New Thread(Sub()
-                                     SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
-                                     Dim timer As New Windows.Forms.Timer With {.Interval = 150}
-                                     AddHandler timer.Tick, Sub()
-                                                                For Each finestra As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                                                    If finestra.Visible Then automazione(finestra)
-                                                                Next
-                                                            End Sub
-                                     timer.Start()
-                                     Try
-                                         azione()
-                                     Catch ex As Exception
-                                         errore = ex
-                                     Finally
-                                         timer.Dispose()
-                                     End Try
-                                 End Sub)
-        thread.SetApartmentState(ApartmentState.STA)
-        thread.Start()
-        If Not thread.Join(secondi * 1000) Then
+        Dim fatto As New ManualResetEventSlim
+        _azioniUI.Add(Sub()
+                          Dim timer As New Windows.Forms.Timer With {.Interval = 150}
+                          AddHandler timer.Tick, Sub()
+                                                     For Each finestra As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                                         If finestra.Visible Then automazione(finestra)
+                                                     Next
+                                                 End Sub
+                          timer.Start()
+                          Try
+                              azione()
+                          Catch ex As Exception
+                              errore = ex
+                          Finally
+                              timer.Dispose()
+                              ' Takes the quit messages of Application.ExitThread, which would end the next dialogs.
+                              For i As Integer = 1 To 5
+                                  Application.DoEvents()
+                              Next
+                              fatto.Set()
+                          End Try
+                      End Sub)
+        If Not fatto.Wait(secondi * 1000) Then
             Throw New TimeoutException("La finestra non si è chiusa entro " & secondi & " secondi.")
         End If
         If errore IsNot Nothing Then Throw New Exception(errore.Message, errore)
@@ -173,6 +210,17 @@ Friend Class RegistroDiProva
                 End If
             End Using
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Deletes a key that a Windows machine may lack; it is created again afterwards.
+    ''' </summary>
+    Public Sub Rimuovi(ByVal radice As RegistryKey, ByVal chiave As String)
+        Using k As RegistryKey = radice.OpenSubKey(chiave)
+            If k Is Nothing Then Return
+        End Using
+        radice.DeleteSubKeyTree(chiave)
+        _ripristini.Add(Sub() radice.CreateSubKey(chiave).Close())
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -8,15 +8,6 @@ Public Class LicenzaTest
 
     Private Const CHIAVE As String = "SOFTWARE\GalmeTor S.p.A.\Shared"
 
-    Private Shared Function Controllo(Of T As Control)(ByVal finestra As Form, ByVal nome As String) As T
-        Return CType(finestra.Controls.Find(nome, True)(0), T)
-    End Function
-
-    Private Shared Sub Clicca(ByVal finestra As Form, ByVal nome As String)
-        ' After the timer's tick, so a dialog the click opens does not run inside it.
-        finestra.BeginInvoke(New Action(AddressOf Controllo(Of Button)(finestra, nome).PerformClick))
-    End Sub
-
     <Fact>
     Public Sub SenzaLicenzaLaFinestraCredenzialiChiedeICodiciEUnaLicenzaRifiutataOffreRiprova()
         Dim cartellaGb As String = NuovaCartella()
@@ -46,17 +37,17 @@ Public Class LicenzaTest
                                      If fase = 0 Then aperture += 1
                                      Select Case fase
                                          Case 2
-                                             Controllo(Of TextBox)(finestra, "txtCodLicenza").Text = "LICENZA"
+                                             CType(finestra, frmCredenziali).txtCodLicenza.Text = "LICENZA"
                                          Case 4
-                                             Controllo(Of TextBox)(finestra, "txtPwdLicenza").Text = "CODICE"
+                                             CType(finestra, frmCredenziali).txtPwdLicenza.Text = "CODICE"
                                          Case 6
                                              aperture += 1
                                              fase += 1
-                                             Clicca(finestra, "bntAnnulla")
+                                             Clicca(CType(finestra, frmCredenziali).bntAnnulla)
                                              Return
                                      End Select
                                      fase += 1
-                                     Clicca(finestra, "btnOk")
+                                     Clicca(CType(finestra, frmCredenziali).btnOk)
                                  End If
                              End Sub)
             server.Ferma()

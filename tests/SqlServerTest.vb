@@ -1,0 +1,134 @@
+Imports System.Reflection
+Imports Microsoft.Win32
+
+''' <summary>
+''' The MS SQL Server setup, through Program's autorun step and frmSqlSetup as Program.Main goes on
+''' past a valid MS SQL Server licence, with the SQL Server setup stand-in served for download.
+''' </summary>
+Public Class SqlServerTest
+
+    Private Const CHIAVE_RUN As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
+    Private Const CHIAVE_SQL As String = "SOFTWARE\Microsoft\Microsoft SQL Server\"
+
+    Private ReadOnly _messaggi As New List(Of String)
+
+    ''' <summary>
+    ''' The registry of the try: packages present, the instance's keys removed afterwards.
+    ''' </summary>
+    Private Shared Function RegistroIstanza(ByVal istanza As String) As RegistroDiProva
+        Dim registro As New RegistroDiProva
+        PacchettiPresenti(registro)
+        registro.Imposta(Registry.LocalMachine, CHIAVE_SQL & "Instance Names\SQL", istanza, Nothing)
+        registro.Proteggi(Registry.LocalMachine, CHIAVE_SQL & "MSSQL12." & istanza)
+        Return registro
+    End Function
+
+    ''' <summary>
+    ''' Program.Main past the licence: the autorun step when SQL Server is not installed, then frmSqlSetup.
+    ''' </summary>
+    Private Shared Sub AvviaSetupSql(ByVal automazione As Action(Of Form))
+        EseguiSuThreadUI(Sub()
+                             Dim programma As Type = GetType(Program)
+                             If Not CBool(programma.GetMethod("IsSqlInstallato", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)) Then
+                                 programma.GetMethod("GestioneAutoRunRegistro", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
+                             End If
+                             Application.Run(New frmSqlSetup)
+                         End Sub, automazione)
+    End Sub
+
+    Private Function Messaggio(ByVal finestra As Form, ByVal risposta As DialogResult) As Boolean
+        If TestoMessaggio(finestra) Is Nothing Then Return False
+        _messaggi.Add(TestoMessaggio(finestra))
+        finestra.DialogResult = risposta
+        Return True
+    End Function
+
+    <Fact>
+    Public Sub SecondoAvvioCancellaLAutorunInstallaLIstanzaImpostaLaLinguaDiSaEInstallaGB()
+        Dim cartellaGb As String = NuovaCartella()
+        Dim server As ServerStandIn = AvviaServer(CartellaServita)
+        StatoDopoLicenzaValida(Costanti.EnumTipoArchiviDaInstallare.Ms_Sql_Server, cartellaGb)
+        Using registro As RegistroDiProva = RegistroIstanza(GlobalSingleton.Instance.NomeInstanzaSqlToCreate)
+            ' The entry the first run wrote.
+            registro.Imposta(Registry.LocalMachine, CHIAVE_RUN, "GalmeTor.TorreZa", "GalmeTor.GBsetup2.0.exe")
+
+            AvviaSetupSql(Sub(finestra) Messaggio(finestra, DialogResult.OK))
+            server.Ferma()
+
+            Assert.False(IsAutoRunImpostatoSuRegistro())
+            Assert.Equal({Global.GalmeTor.TorreZa.My.Resources.Resources.MSG_VERIFICA_AGGIORNAMENTI_DA_INSTALLARE,
+                          "Windows Firewall non è attivo la regola di esclusione MS SQL Server 2014 Express dovrà essere fatta manualmente"}, _messaggi)
+            Assert.Equal(Costanti.EnumEsitoOperazione.OK, GetMapKey(Costanti.EnumStepInstallazione.INIZIO_INSTALLAZIONE_SQL_SERVER))
+            Assert.Equal(Costanti.EnumEsitoOperazione.OK, GetMapKey(Costanti.EnumStepInstallazione.SET_DEFAULT_LANGUAGE_SA))
+            Assert.Equal(Costanti.EnumEsitoOperazione.WARING, GetMapKey(Costanti.EnumStepInstallazione.SET_REGOLA_FIREWALL))
+            Assert.Equal(Costanti.EnumEsitoOperazione.OK, GetMapKey(Costanti.EnumStepInstallazione.ESEGUI_LIVEUPDATE))
+            Dim binn As String = Path.GetDirectoryName(GetPathExeSql())
+            Assert.Contains("[master] ALTER LOGIN [sa] WITH DEFAULT_LANGUAGE = [Italiano]", File.ReadAllText(Path.Combine(binn, "ADODB.Statements.log")))
+            Dim logSetup As String = File.ReadAllText(GlobalSingleton.Instance.PathDownloads & "SqlInstall.log")
+            Assert.Contains("Setup completed: instance " & GlobalSingleton.Instance.NomeInstanzaSqlToCreate & " installed.", logSetup)
+            Assert.True(AttendiFile(GlobalSingleton.Instance.PathGbExe & "GB.log"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnSetupGiaTentatoSiRiprendeEAnnullarePerAggiornamentiInSospesoNonInstalla()
+        Dim testoPulsante As String = Nothing
+        StatoDopoLicenzaValida(Costanti.EnumTipoArchiviDaInstallare.Ms_Sql_Server, NuovaCartella())
+        File.WriteAllText(GlobalSingleton.Instance.PathDownloads & "SqlInstall.log", "")
+        Using registro As RegistroDiProva = RegistroIstanza(GlobalSingleton.Instance.NomeInstanzaSqlToCreate)
+            registro.Imposta(Registry.LocalMachine, CHIAVE_RUN, "GalmeTor.TorreZa", "GalmeTor.GBsetup2.0.exe")
+
+            AvviaSetupSql(Sub(finestra)
+                              If TypeOf finestra Is frmSqlSetup AndAlso _messaggi.Count > 0 Then
+                                  Clicca(CType(finestra, frmSqlSetup).cmdChiudi)
+                              ElseIf TestoMessaggio(finestra) IsNot Nothing Then
+                                  testoPulsante = CType(Application.OpenForms.OfType(Of frmSqlSetup)().Last(), frmSqlSetup).btnOk.Text
+                                  Messaggio(finestra, DialogResult.Cancel)
+                              End If
+                          End Sub)
+
+            Assert.Equal("Riprendi", testoPulsante)
+            Assert.Equal({Global.GalmeTor.TorreZa.My.Resources.Resources.MSG_VERIFICA_AGGIORNAMENTI_DA_INSTALLARE}, _messaggi)
+            Assert.Empty(GlobalSingleton.Instance.EsitiStep)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnIstanzaNonValidaDaKOEIlReRunProsegueQuandoLIstanzaCe()
+        Const ISTANZA As String = "NOME NON VALIDO"
+        Dim server As ServerStandIn = AvviaServer(CartellaServita)
+        StatoDopoLicenzaValida(Costanti.EnumTipoArchiviDaInstallare.Ms_Sql_Server, NuovaCartella())
+        File.WriteAllText(GlobalSingleton.Instance.PathDownloads & "NEWINSTANCE.GB", "")
+        Dim binn As String = NuovaCartella()
+        Dim rieseguito As Boolean = False
+        Using registro As RegistroDiProva = RegistroIstanza(ISTANZA)
+            registro.Imposta(Registry.LocalMachine, CHIAVE_RUN, "GalmeTor.TorreZa", "GalmeTor.GBsetup2.0.exe")
+
+            AvviaSetupSql(Sub(finestra)
+                              If Messaggio(finestra, If(If(TestoMessaggio(finestra), "").StartsWith("Sarà creata"), DialogResult.Yes, DialogResult.OK)) Then Return
+                              If finestra.Text = "Nome instanza" Then
+                                  finestra.Controls.OfType(Of TextBox)().Single().Text = ISTANZA
+                                  Clicca(CType(finestra.AcceptButton, Button))
+                              ElseIf TypeOf finestra Is frmSqlSetup AndAlso Not rieseguito AndAlso CType(finestra, frmSqlSetup).btnReRun.Visible AndAlso CType(finestra, frmSqlSetup).btnReRun.Enabled Then
+                                  ' The instance appears, as after a setup completed by hand.
+                                  rieseguito = True
+                                  File.WriteAllText(Path.Combine(binn, "sqlservr.exe"), "")
+                                  registro.Imposta(Registry.LocalMachine, CHIAVE_SQL & "Instance Names\SQL", ISTANZA, "MSSQL12." & ISTANZA)
+                                  registro.Imposta(Registry.LocalMachine, CHIAVE_SQL & "MSSQL12." & ISTANZA & "\Setup", "SQLBinRoot", binn)
+                                  Clicca(CType(finestra, frmSqlSetup).btnReRun)
+                              End If
+                          End Sub)
+            server.Ferma()
+
+            Assert.Equal(ISTANZA, GlobalSingleton.Instance.NomeInstanzaSqlToCreate)
+            Assert.Contains("Attenzione!" & Environment.NewLine & "Installazione SQL SERVER 2014 non completata. Contattare il Servizio Assistenza" & Environment.NewLine, _messaggi)
+            Assert.Contains("MS SQL Server non installato." & vbCrLf & "Visualizzare il log per dettagli oppure cliccare su 'Re-run Step'.", _messaggi)
+            Assert.Contains("Error: the instance name '" & ISTANZA & "' is not valid.", File.ReadAllText(GlobalSingleton.Instance.PathDownloads & "SqlInstall.log"))
+            Assert.True(rieseguito)
+            Assert.Equal(Costanti.EnumEsitoOperazione.OK, GetMapKey(Costanti.EnumStepInstallazione.INIZIO_INSTALLAZIONE_SQL_SERVER))
+            Assert.Equal(Costanti.EnumEsitoOperazione.OK, GetMapKey(Costanti.EnumStepInstallazione.SET_DEFAULT_LANGUAGE_SA))
+            Assert.True(AttendiFile(GlobalSingleton.Instance.PathGbExe & "GB.log"))
+        End Using
+    End Sub
+
+End Class
