@@ -13,13 +13,14 @@ Public Class SqlServerTest
     Private ReadOnly _messaggi As New List(Of String)
 
     ''' <summary>
-    ''' The registry of the try: packages present, the instance's keys removed afterwards.
+    ''' The registry of the try: packages present, SQL Server's keys removed afterwards. They are
+    ''' not opened before the setup writes them: Mono's registry keeps a key as this process first
+    ''' read it.
     ''' </summary>
-    Private Shared Function RegistroIstanza(ByVal istanza As String) As RegistroDiProva
+    Private Shared Function RegistroIstanza() As RegistroDiProva
         Dim registro As New RegistroDiProva
         PacchettiPresenti(registro)
-        registro.Imposta(Registry.LocalMachine, CHIAVE_SQL & "Instance Names\SQL", istanza, Nothing)
-        registro.Proteggi(Registry.LocalMachine, CHIAVE_SQL & "MSSQL12." & istanza)
+        registro.Proteggi(Registry.LocalMachine, CHIAVE_SQL)
         Return registro
     End Function
 
@@ -48,14 +49,15 @@ Public Class SqlServerTest
         Dim cartellaGb As String = NuovaCartella()
         Dim server As ServerStandIn = AvviaServer(CartellaServita)
         StatoDopoLicenzaValida(Costanti.EnumTipoArchiviDaInstallare.Ms_Sql_Server, cartellaGb)
-        Using registro As RegistroDiProva = RegistroIstanza(GlobalSingleton.Instance.NomeInstanzaSqlToCreate)
+        Using registro As RegistroDiProva = RegistroIstanza()
             ' The entry the first run wrote.
             registro.Imposta(Registry.LocalMachine, CHIAVE_RUN, "GalmeTor.TorreZa", "GalmeTor.GBsetup2.0.exe")
 
             AvviaSetupSql(Sub(finestra) Messaggio(finestra, DialogResult.OK))
             server.Ferma()
 
-            Assert.False(IsAutoRunImpostatoSuRegistro())
+            ' Read as Program writes it: Mono's registry keeps "Run\" apart from "Run".
+            Assert.Null(Registry.LocalMachine.OpenSubKey(CHIAVE_RUN & "\").GetValue("GalmeTor.TorreZa"))
             Assert.Equal({Global.GalmeTor.TorreZa.My.Resources.Resources.MSG_VERIFICA_AGGIORNAMENTI_DA_INSTALLARE,
                           "Windows Firewall non è attivo la regola di esclusione MS SQL Server 2014 Express dovrà essere fatta manualmente"}, _messaggi)
             Assert.Equal(Costanti.EnumEsitoOperazione.OK, GetMapKey(Costanti.EnumStepInstallazione.INIZIO_INSTALLAZIONE_SQL_SERVER))
@@ -75,7 +77,7 @@ Public Class SqlServerTest
         Dim testoPulsante As String = Nothing
         StatoDopoLicenzaValida(Costanti.EnumTipoArchiviDaInstallare.Ms_Sql_Server, NuovaCartella())
         File.WriteAllText(GlobalSingleton.Instance.PathDownloads & "SqlInstall.log", "")
-        Using registro As RegistroDiProva = RegistroIstanza(GlobalSingleton.Instance.NomeInstanzaSqlToCreate)
+        Using registro As RegistroDiProva = RegistroIstanza()
             registro.Imposta(Registry.LocalMachine, CHIAVE_RUN, "GalmeTor.TorreZa", "GalmeTor.GBsetup2.0.exe")
 
             AvviaSetupSql(Sub(finestra)
@@ -101,7 +103,7 @@ Public Class SqlServerTest
         File.WriteAllText(GlobalSingleton.Instance.PathDownloads & "NEWINSTANCE.GB", "")
         Dim binn As String = NuovaCartella()
         Dim rieseguito As Boolean = False
-        Using registro As RegistroDiProva = RegistroIstanza(ISTANZA)
+        Using registro As RegistroDiProva = RegistroIstanza()
             registro.Imposta(Registry.LocalMachine, CHIAVE_RUN, "GalmeTor.TorreZa", "GalmeTor.GBsetup2.0.exe")
 
             AvviaSetupSql(Sub(finestra)
