@@ -45,6 +45,28 @@ Public Class SqlServerTest
     End Function
 
     <Fact>
+    Public Sub IlPrimoAvvioScriveLAutorunEOffreIlRiavvioIlSecondoLoCancella()
+        Dim fileAvvii As String = Path.Combine(NuovaCartella(), "primo-avvio.txt")
+        Using registro As RegistroDiProva = RegistroIstanza()
+            registro.Imposta(Registry.LocalMachine, CHIAVE_RUN, "GalmeTor.TorreZa", Nothing)
+            For Each avvio As Integer In {1, 2}
+                Dim info As New ProcessStartInfo("mono", """" & Path.Combine(CartellaTest, "PrimoAvvio.exe") & """ """ & fileAvvii & """ GBTEST") With {.UseShellExecute = False}
+                info.EnvironmentVariables("MONO_IOMAP") = "all"
+                Using pro As Process = Process.Start(info)
+                    Assert.True(pro.WaitForExit(60000))
+                End Using
+            Next
+        End Using
+
+        ' The first run writes the entry, offers the reboot and ends; the second deletes the entry.
+        Assert.Equal("autorun: nessuno" & vbLf &
+                     "messaggio: Per completare l'installazione è necessario eseguire il riavvio del sistema." & Environment.NewLine & "Riavviare il sistema ora?" & vbLf &
+                     "messaggio: L'installazione di MS SQL Server 2014 Express sarà completata al prossimo riavvio del sistema." & vbLf &
+                     "autorun: " & GetPathConBarraFinale(CartellaTest.TrimEnd("/"c)) & "GalmeTor.GBsetup2.0.exe" & vbLf &
+                     "autorun: nessuno" & vbLf, File.ReadAllText(fileAvvii))
+    End Sub
+
+    <Fact>
     Public Sub SecondoAvvioCancellaLAutorunInstallaLIstanzaImpostaLaLinguaDiSaEInstallaGB()
         Dim cartellaGb As String = NuovaCartella()
         Dim server As ServerStandIn = AvviaServer(CartellaServita)
