@@ -179,11 +179,7 @@ Public Class DoInstall
     End Function
 
     Private Function VerificaNetFramework() As Costanti.EnumEsitoOperazione
-        Dim release As Object = Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\NET Framework Setup\NDP\v4\Full", "Release", Nothing)
-        If release Is Nothing Then
-            Return Costanti.EnumEsitoOperazione.WARING
-        End If
-        Return Esito(CInt(release) >= Costanti.G_NET_FRAMEWORK_RELEASE_MINIMA)
+        Return EsitoDaRegistro("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\NET Framework Setup\NDP\v4\Full", "Release", Costanti.G_NET_FRAMEWORK_RELEASE_MINIMA)
     End Function
 
     Private Function VerificaRam() As Costanti.EnumEsitoOperazione
@@ -196,11 +192,7 @@ Public Class DoInstall
     End Function
 
     Private Function VerificaVelocitaCpu() As Costanti.EnumEsitoOperazione
-        Dim mhz As Object = Registry.GetValue("HKEY_LOCAL_MACHINE\HARDWARE\DESCRIPTION\System\CentralProcessor\0", "~MHz", Nothing)
-        If mhz Is Nothing Then
-            Return Costanti.EnumEsitoOperazione.WARING
-        End If
-        Return Esito(CInt(mhz) >= Costanti.G_VELOCITA_CPU_MINIMA_MHZ)
+        Return EsitoDaRegistro("HKEY_LOCAL_MACHINE\HARDWARE\DESCRIPTION\System\CentralProcessor\0", "~MHz", Costanti.G_VELOCITA_CPU_MINIMA_MHZ)
     End Function
 
     ''' <summary>
@@ -385,6 +377,17 @@ Public Class DoInstall
 
     Private Shared Function Esito(ByVal requisitoSoddisfatto As Boolean) As Costanti.EnumEsitoOperazione
         Return If(requisitoSoddisfatto, Costanti.EnumEsitoOperazione.OK, Costanti.EnumEsitoOperazione.KO)
+    End Function
+
+    ''' <summary>
+    ''' A value of the registry against its minimum; WARING where it cannot be read.
+    ''' </summary>
+    Private Shared Function EsitoDaRegistro(ByVal chiave As String, ByVal nome As String, ByVal minimo As Integer) As Costanti.EnumEsitoOperazione
+        Dim valore As Object = Registry.GetValue(chiave, nome, Nothing)
+        If valore Is Nothing Then
+            Return Costanti.EnumEsitoOperazione.WARING
+        End If
+        Return Esito(CInt(valore) >= minimo)
     End Function
 
     Private Sub SalvaEsito(ByVal stepInstallazione As Costanti.EnumStepInstallazione, ByVal esito As Costanti.EnumEsitoOperazione)
