@@ -155,4 +155,16 @@ Public Class SqlServerTest
         End Using
     End Sub
 
+    <Fact>
+    Public Sub IlLogDelSetupSSMSDaOKSoloConCodiceDiUscitaZero()
+        StatoDopoLicenzaValida(Costanti.EnumTipoArchiviDaInstallare.Ms_Sql_Server, NuovaCartella())
+        Dim esiti As New List(Of Costanti.EnumEsitoOperazione)
+        AddHandler G_doInstall.SetupSSMSTerminatoEvent, Sub(e) esiti.Add(e.DatiEventArgs.EsitoStep)
+        For Each riga As String In {"EXIT CODE=0", "EXIT CODE=1603"}
+            File.WriteAllText(GlobalSingleton.Instance.PathDownloads & "SSMSInstall.log", "Setup SSMS" & vbLf & riga & vbLf)
+            G_doInstall.LogSSMS()
+        Next
+        Assert.Equal("OK KO", String.Join(" ", esiti))
+    End Sub
+
 End Class
