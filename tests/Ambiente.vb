@@ -96,6 +96,17 @@ Friend Module Ambiente
     End Sub
 
     ''' <summary>
+    ''' Records and answers a message box; False for any other window.
+    ''' </summary>
+    Public Function RispondiMessaggio(ByVal finestra As Form, ByVal messaggi As List(Of String), ByVal risposta As DialogResult) As Boolean
+        Dim testo As String = TestoMessaggio(finestra)
+        If testo Is Nothing Then Return False
+        messaggi.Add(testo)
+        finestra.DialogResult = risposta
+        Return True
+    End Function
+
+    ''' <summary>
     ''' Clicks a button after the timer's tick, so a dialog the click opens does not run inside it.
     ''' </summary>
     Public Sub Clicca(ByVal pulsante As Button)

@@ -36,7 +36,6 @@ Public Class DownloadTest
         Dim servita As String = NuovaCartella()
         My.Computer.FileSystem.CopyDirectory(CartellaServita, servita)
         File.Delete(Path.Combine(servita, "ftpnet", "GbCheckDatabase.exe.zip"))
-        Dim splash As New List(Of String)
         Dim messaggi As New List(Of String)
         Using registro As New RegistroDiProva
             PacchettiPresenti(registro)
@@ -48,11 +47,8 @@ Public Class DownloadTest
                                  Application.Run(frm)
                              End Sub,
                              Sub(finestra)
-                                 If TestoMessaggio(finestra) IsNot Nothing Then
-                                     messaggi.Add(TestoMessaggio(finestra))
-                                     finestra.DialogResult = DialogResult.OK
-                                 ElseIf TypeOf finestra Is frmAccessSetup AndAlso messaggi.Count > 0 Then
-                                     splash.Add(CType(finestra, frmAccessSetup).lblStep2.Text)
+                                 If RispondiMessaggio(finestra, messaggi, DialogResult.OK) Then Return
+                                 If TypeOf finestra Is frmAccessSetup AndAlso messaggi.Count > 0 Then
                                      Clicca(CType(finestra, frmAccessSetup).cmdChiudi)
                                  End If
                              End Sub)

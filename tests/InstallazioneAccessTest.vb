@@ -16,10 +16,7 @@ Public Class InstallazioneAccessTest
 
             EseguiSuThreadUI(Sub() Application.Run(New frmAccessSetup),
                              Sub(finestra)
-                                 If TestoMessaggio(finestra) IsNot Nothing Then
-                                     messaggi.Add(TestoMessaggio(finestra))
-                                     finestra.DialogResult = DialogResult.OK
-                                 End If
+                                 RispondiMessaggio(finestra, messaggi, DialogResult.OK)
                              End Sub)
             server.Ferma()
 
@@ -69,10 +66,8 @@ Public Class InstallazioneAccessTest
                                  Application.Run(frmSetup)
                              End Sub,
                              Sub(finestra)
-                                 If TestoMessaggio(finestra) IsNot Nothing Then
-                                     messaggi.Add(TestoMessaggio(finestra))
-                                     finestra.DialogResult = DialogResult.OK
-                                 ElseIf TypeOf finestra Is frmViewLog Then
+                                 If RispondiMessaggio(finestra, messaggi, DialogResult.OK) Then Return
+                                 If TypeOf finestra Is frmViewLog Then
                                      Dim txtLog As TextBox = CType(finestra, frmViewLog).txtLog
                                      logVisto = If(txtLog.ReadOnly, txtLog.Text, "")
                                      finestra.Close()

@@ -37,13 +37,6 @@ Public Class SqlServerTest
                          End Sub, automazione)
     End Sub
 
-    Private Function Messaggio(ByVal finestra As Form, ByVal risposta As DialogResult) As Boolean
-        If TestoMessaggio(finestra) Is Nothing Then Return False
-        _messaggi.Add(TestoMessaggio(finestra))
-        finestra.DialogResult = risposta
-        Return True
-    End Function
-
     <Fact>
     Public Sub IlPrimoAvvioScriveLAutorunEOffreIlRiavvioIlSecondoLoCancella()
         Dim fileAvvii As String = Path.Combine(NuovaCartella(), "primo-avvio.txt")
@@ -75,7 +68,7 @@ Public Class SqlServerTest
             ' The entry the first run wrote.
             registro.Imposta(Registry.LocalMachine, CHIAVE_RUN, "GalmeTor.TorreZa", "GalmeTor.GBsetup2.0.exe")
 
-            AvviaSetupSql(Sub(finestra) Messaggio(finestra, DialogResult.OK))
+            AvviaSetupSql(Sub(finestra) RispondiMessaggio(finestra, _messaggi, DialogResult.OK))
             server.Ferma()
 
             ' Read as Program writes it: Mono's registry keeps "Run\" apart from "Run".
@@ -107,7 +100,7 @@ Public Class SqlServerTest
                                   Clicca(CType(finestra, frmSqlSetup).cmdChiudi)
                               ElseIf TestoMessaggio(finestra) IsNot Nothing Then
                                   testoPulsante = CType(Application.OpenForms.OfType(Of frmSqlSetup)().Last(), frmSqlSetup).btnOk.Text
-                                  Messaggio(finestra, DialogResult.Cancel)
+                                  RispondiMessaggio(finestra, _messaggi, DialogResult.Cancel)
                               End If
                           End Sub)
 
@@ -129,7 +122,7 @@ Public Class SqlServerTest
             registro.Imposta(Registry.LocalMachine, CHIAVE_RUN, "GalmeTor.TorreZa", "GalmeTor.GBsetup2.0.exe")
 
             AvviaSetupSql(Sub(finestra)
-                              If Messaggio(finestra, If(If(TestoMessaggio(finestra), "").StartsWith("Sarà creata"), DialogResult.Yes, DialogResult.OK)) Then Return
+                              If RispondiMessaggio(finestra, _messaggi, If(If(TestoMessaggio(finestra), "").StartsWith("Sarà creata"), DialogResult.Yes, DialogResult.OK)) Then Return
                               If finestra.Text = "Nome instanza" Then
                                   finestra.Controls.OfType(Of TextBox)().Single().Text = ISTANZA
                                   Clicca(CType(finestra.AcceptButton, Button))
