@@ -440,6 +440,7 @@ Public Class frmSqlSetup
                        btnDisinstalla.Visible = False
                        strPathExeSql = ModMain.GetPathExeSql()
                        If Len(strPathExeSql) > 0 And My.Computer.FileSystem.FileExists(strPathExeSql) Then
+                           btnDisinstalla.Visible = True
                            LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " --> Path exe sql:" + strPathExeSql)
                            LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " --> Instanza " + GlobalSingleton.Instance.NomeInstanzaSqlToCreate + " già installata visualizzo il pulsante per la rimozione")
                        Else
@@ -934,11 +935,13 @@ Public Class frmSqlSetup
                     Threading.Thread.Sleep(1500)
                     System.Windows.Forms.Application.DoEvents()
                 Loop
-                If My.Computer.FileSystem.FileExists(ModMain.GetPathExeSql) Then
-                    btnDisinstalla.Visible = False
-                End If
                 strAction.Length = 0
-                strAction.AppendFormat("Instanza {0} rimossa correttamente.", GlobalSingleton.Instance.NomeInstanzaSqlToCreate)
+                If Not My.Computer.FileSystem.FileExists(ModMain.GetPathExeSql) Then
+                    btnDisinstalla.Visible = False
+                    strAction.AppendFormat("Instanza {0} rimossa correttamente.", GlobalSingleton.Instance.NomeInstanzaSqlToCreate)
+                Else
+                    strAction.AppendFormat("Instanza {0} non rimossa.", GlobalSingleton.Instance.NomeInstanzaSqlToCreate)
+                End If
                 MessageBox.Show(Me, strAction.ToString, "GalmeTor.GBsetup2.0", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
 
