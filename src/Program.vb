@@ -168,7 +168,8 @@ Public Class Program
                         keyGbImpostazioni = Registry.LocalMachine.CreateSubKey("Software\GalmeTor S.p.A.\Shared\")
                     End If
 
-                    Registry.LocalMachine.OpenSubKey("Software\GalmeTor S.p.A.\Shared\", True).SetValue("TipoDatabase", "SQL_SERVER", RegistryValueKind.String)
+                    keyGbImpostazioni.SetValue("TipoDatabase", "SQL_SERVER", RegistryValueKind.String)
+                    keyGbImpostazioni.Close()
 
                 Else
                     GlobalSingleton.Instance.TipoArchiviDaInstallareScelto = Costanti.EnumTipoArchiviDaInstallare.Ms_Access
@@ -179,7 +180,8 @@ Public Class Program
                         keyGbImpostazioni = Registry.LocalMachine.CreateSubKey("Software\GalmeTor S.p.A.\Shared\")
                     End If
 
-                    Registry.LocalMachine.OpenSubKey("Software\GalmeTor S.p.A.\Shared\", True).SetValue("TipoDatabase", "ACCESS", RegistryValueKind.String)
+                    keyGbImpostazioni.SetValue("TipoDatabase", "ACCESS", RegistryValueKind.String)
+                    keyGbImpostazioni.Close()
 
                 End If
 
@@ -292,6 +294,7 @@ Public Class Program
                     ' failure is only logged.
                     keyRunOnce.SetValue("GalmeTor.TorreZa", _
                     GetPathConBarraFinale(My.Application.Info.DirectoryPath) & Costanti.G_TITOLO & ".exe", RegistryValueKind.String)
+                    keyRunOnce.Close()
 
                     LogService.INSTANCE.Info("Chiave scritta su registro")
 
@@ -317,7 +320,9 @@ Public Class Program
                     LogService.INSTANCE.Info("Chiave su registro presente la elimino")
 
                     ' Passing False means a missing value does not throw.
-                    Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run\", True).DeleteValue("GalmeTor.TorreZa", False)
+                    Using keyRun As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run\", True)
+                        keyRun.DeleteValue("GalmeTor.TorreZa", False)
+                    End Using
 
                     LogService.INSTANCE.Info("Chiave su registro eliminata")
 

@@ -9,14 +9,18 @@ Public Class frmSelezionaTipoArchivio
         _isCloseOK = True
         GlobalSingleton.Instance().TipoArchiviDaInstallareScelto = Costanti.EnumTipoArchiviDaInstallare.Ms_Sql_Server
         ' OpenSubKey returns Nothing if the key is missing, so it must already exist.
-        Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\GalmeTor S.p.A.\Shared\", True).SetValue("TipoDatabase", "SQL_SERVER", Microsoft.Win32.RegistryValueKind.String)
+        Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\GalmeTor S.p.A.\Shared\", True)
+            key.SetValue("TipoDatabase", "SQL_SERVER", Microsoft.Win32.RegistryValueKind.String)
+        End Using
         Me.Close()
     End Sub
 
     Private Sub btnAccess_Click(sender As Object, e As EventArgs) Handles btnAccess.Click
         _isCloseOK = True
         GlobalSingleton.Instance().TipoArchiviDaInstallareScelto = Costanti.EnumTipoArchiviDaInstallare.Ms_Access
-        Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\GalmeTor S.p.A.\Shared\", True).SetValue("TipoDatabase", "ACCESS", Microsoft.Win32.RegistryValueKind.String)
+        Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\GalmeTor S.p.A.\Shared\", True)
+            key.SetValue("TipoDatabase", "ACCESS", Microsoft.Win32.RegistryValueKind.String)
+        End Using
         Me.Close()
     End Sub
 
