@@ -28,7 +28,7 @@ Public Class DownloadFiles
             GlobalSingleton.Instance.FilesToDownloads.Item(_NomeFileInDownloading).BytesReceived = e.BytesReceived
         End If
 
-        RaiseEvent UpdateProgress(100 * e.BytesReceived / e.TotalBytesToReceive)
+        RaiseEvent UpdateProgress(e.ProgressPercentage)
 
     End Sub
 
