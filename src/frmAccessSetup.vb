@@ -533,8 +533,7 @@ Public Class frmAccessSetup
 
     ''' <summary>
     ''' Final handler. It sets the install-row icons, starts GB if GB.exe exists, and then closes
-    ''' the wizard through frmAccessSetup_FormClosing. Any exception here is swallowed without
-    ''' logging.
+    ''' the wizard through frmAccessSetup_FormClosing. Any exception here is only logged.
     ''' </summary>
     Private Sub SetupGBTerminato(ByVal arg As GbEventArgs)
 
@@ -580,6 +579,7 @@ Public Class frmAccessSetup
             frmAccessSetup_FormClosing(Me, New FormClosingEventArgs(CloseReason.UserClosing, False))
 
         Catch ex As Exception
+            LogService.INSTANCE.Errore(GetCurrentMethod() + " --> ERRORE " & ex.Message & " " & ex.StackTrace)
         End Try
 
     End Sub

@@ -77,6 +77,7 @@ Public Class frmSqlSetup
                 RemoveHandler ModMain.G_doInstall.SetupSSMSTerminatoEvent, AddressOf SetupTerminatoSSMS
                 RemoveHandler ModMain.G_doInstall.SplashFormEvent, AddressOf SplashFormUpdate
                 RemoveHandler ModMain.G_doInstall.AggiornaDescrizioneStep, AddressOf AggiornaDescrizioneStep
+                RemoveHandler ModMain.G_doInstall.AggiornaOnlyStep, AddressOf AggiornaOnlyStep
                 RemoveHandler _downloadFiles.SplashFormEvent, AddressOf SplashFormUpdate
                 RemoveHandler _downloadFiles.UpdateProgress, AddressOf UpdateProgress
                 LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " --> EXIT")
@@ -158,7 +159,7 @@ Public Class frmSqlSetup
             _statoForm = Costanti.EnumStatoForm.NessunaOperazioneInEsecuzione
             frmSqlSetup_FormClosing(Me, New FormClosingEventArgs(CloseReason.UserClosing, False))
         Catch ex As Exception
-
+            LogService.INSTANCE.Errore(ModMain.GetCurrentMethod + " --> ERRORE " + ex.Message + " " + ex.StackTrace)
         End Try
 
     End Sub
@@ -587,7 +588,6 @@ Public Class frmSqlSetup
                            lblStep7.Font = lblStep1.Font
                            lblStep8.Font = lblStep1.Font
                            lblStep9.Font = lblStep1.Font
-                           lblStep10.Font = lblStep1.Font
                        End Sub)
 
             ElseIf nrStep = Costanti.EnumStepInstallazione.SET_REGOLA_FIREWALL Or nrStep = Costanti.EnumStepInstallazione.SETUP_COMPLETATO Then
