@@ -30,7 +30,7 @@ Public Class GlobalSingleton
     Private _isLicenzaAbilitataInstallazioneDataBaseSqlServer As Boolean = False
 
     Private _tipoArchiviDaInstallareScelto As Costanti.EnumTipoArchiviDaInstallare
-    Private _desDenominazioneUtente As String
+    Private _desDenominazioneUtente As String = ""
     Public NomeInstanzaSqlToCreate As String = "GB_MSSQL_EXPRESS"
 
     ''' <summary>   Nome : Instance<br></br>

@@ -5,7 +5,7 @@ Public Class frmPassword
     ''' </summary>
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         Try
-            If TextBox1.Text.Length = 0 Then
+            If Trim(TextBox1.Text).Length = 0 Then
                 MsgBox("Password utente obligatoria." + vbNewLine + _
                       "Per proseguire è necessario specificare la password dell'utente.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "GalmeTor.GBsetup2.0")
                 Exit Sub
