@@ -162,39 +162,42 @@ Public Class SqlServerTest
         File.Copy(Path.Combine(CartellaTest, Costanti.G_EXE_SQL_INSTALLAZIONE), setup)
         Dim cartellaCorrente As String = Environment.CurrentDirectory
         Environment.CurrentDirectory = GlobalSingleton.Instance.PathDownloads
-        Using registro As RegistroDiProva = RegistroIstanza()
-            ' The instance as the setup installs it, in a process of its own.
-            Using pro As Process = Process.Start(New ProcessStartInfo("mono", """" & setup & """ /ACTION=Install /INSTANCENAME=" & istanza & " /INSTANCEDIR=" & NuovaCartella()) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                pro.StandardOutput.ReadToEnd()
-                pro.WaitForExit()
-            End Using
-            Dim sqlservr As String = GetPathExeSql()
+        Try
+            Using registro As RegistroDiProva = RegistroIstanza()
+                ' The instance as the setup installs it, in a process of its own.
+                Using pro As Process = Process.Start(New ProcessStartInfo("mono", """" & setup & """ /ACTION=Install /INSTANCENAME=" & istanza & " /INSTANCEDIR=" & NuovaCartella()) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                    pro.StandardOutput.ReadToEnd()
+                    pro.WaitForExit()
+                End Using
+                Dim sqlservr As String = GetPathExeSql()
 
-            AvviaSetupSql(Sub(finestra)
-                              Dim testo As String = TestoMessaggio(finestra)
-                              If testo IsNot Nothing Then
-                                  RispondiMessaggio(finestra, _messaggi, If(testo.Contains("Procedere con la rimozione"), DialogResult.Yes, DialogResult.Cancel))
-                              ElseIf TypeOf finestra Is frmSqlSetup Then
-                                  Dim frm As frmSqlSetup = CType(finestra, frmSqlSetup)
-                                  ' Once the pending updates prompt is answered, and again once the removal is reported.
-                                  If fase = 0 AndAlso _messaggi.Count = 1 Then
-                                      fase = 1
-                                      visibilePrima = frm.btnDisinstalla.Visible
-                                      Clicca(If(visibilePrima, frm.btnDisinstalla, frm.cmdChiudi))
-                                  ElseIf fase = 1 AndAlso _messaggi.Count = 3 AndAlso frm.PanelBottom.Enabled Then
-                                      fase = 2
-                                      visibileDopo = frm.btnDisinstalla.Visible
-                                      Clicca(frm.cmdChiudi)
+                AvviaSetupSql(Sub(finestra)
+                                  Dim testo As String = TestoMessaggio(finestra)
+                                  If testo IsNot Nothing Then
+                                      RispondiMessaggio(finestra, _messaggi, If(testo.Contains("Procedere con la rimozione"), DialogResult.Yes, DialogResult.Cancel))
+                                  ElseIf TypeOf finestra Is frmSqlSetup Then
+                                      Dim frm As frmSqlSetup = CType(finestra, frmSqlSetup)
+                                      ' Once the pending updates prompt is answered, and again once the removal is reported.
+                                      If fase = 0 AndAlso _messaggi.Count = 1 Then
+                                          fase = 1
+                                          visibilePrima = frm.btnDisinstalla.Visible
+                                          Clicca(If(visibilePrima, frm.btnDisinstalla, frm.cmdChiudi))
+                                      ElseIf fase = 1 AndAlso _messaggi.Count = 3 AndAlso frm.PanelBottom.Enabled Then
+                                          fase = 2
+                                          visibileDopo = frm.btnDisinstalla.Visible
+                                          Clicca(frm.cmdChiudi)
+                                      End If
                                   End If
-                              End If
-                          End Sub)
+                              End Sub)
 
-            Assert.True(visibilePrima)
-            Assert.Equal("Instanza " & istanza & " rimossa correttamente.", _messaggi.Last())
-            Assert.False(visibileDopo)
-            Assert.False(File.Exists(sqlservr))
-        End Using
-        Environment.CurrentDirectory = cartellaCorrente
+                Assert.True(visibilePrima)
+                Assert.Equal("Instanza " & istanza & " rimossa correttamente.", _messaggi.Last())
+                Assert.False(visibileDopo)
+                Assert.False(File.Exists(sqlservr))
+            End Using
+        Finally
+            Environment.CurrentDirectory = cartellaCorrente
+        End Try
     End Sub
 
     <Fact>
