@@ -55,9 +55,9 @@ Public Class Watcher
             If e.ChangeType = WatcherChangeTypes.Created Or e.ChangeType = WatcherChangeTypes.Changed Then
                 ' Upper-casing both sides makes the match case-insensitive. The leading backslash
                 ' means a name like MySqlInstall.log does not match.
-                If e.FullPath.Replace(Path.DirectorySeparatorChar, "\"c).ToUpper().Contains("\" & "SqlInstall.log".ToUpper) Then G_doInstall.LogSetupAggiornato(False)
+                If e.FullPath.Replace(Path.DirectorySeparatorChar, "\"c).ToUpper().Contains("\" & Costanti.G_NOMEFILELOG_SqlInstall.ToUpper) Then G_doInstall.LogSetupAggiornato(False)
 
-                If e.FullPath.Replace(Path.DirectorySeparatorChar, "\"c).ToUpper().Contains("\" & "SSMSInstall.log".ToUpper) Then G_doInstall.LogSSMS()
+                If e.FullPath.Replace(Path.DirectorySeparatorChar, "\"c).ToUpper().Contains("\" & Costanti.G_NOMEFILELOG_SSMSInstall.ToUpper) Then G_doInstall.LogSSMS()
 
             End If
             LogService.INSTANCE.Debug(GetCurrentMethod() & " --> EXIT")

@@ -288,7 +288,7 @@ Public Class frmAccessSetup
                                   lblTitolo.Text = lblStep1.Text
                                   lblDescrizioneStep.Text = My.MySettings.Default.TIPO_INSTALLAZIONE_ACCESS
                                   'Coloro lo step alla prima posizione
-                                  lblStep1.Font = New Font("Verdana", 9.75, FontStyle.Bold)
+                                  lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                               End Sub)
                 ' DOWNLOAD_FILES is the only case that makes the overall bar visible again after
                 ' frmAccessSetup_Load hid it.
@@ -297,7 +297,7 @@ Public Class frmAccessSetup
                     Me.Invoke(Sub()
                                   lblTitolo.Text = lblStep2.Text
                                   lblDescrizioneStep.Text = My.MySettings.Default.DOWNLOAD_FILES_ACCESS
-                                  lblStep1.Font = New Font("Verdana", 9.75, FontStyle.Bold)
+                                  lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                                   lblStep2.Font = lblStep1.Font
 
                               End Sub)
@@ -307,7 +307,7 @@ Public Class frmAccessSetup
                     Me.Invoke(Sub()
                                   lblTitolo.Text = lblStep3.Text
                                   lblDescrizioneStep.Text = My.MySettings.Default.VERIFICHE_ACCESS
-                                  lblStep1.Font = New Font("Verdana", 9.75, FontStyle.Bold)
+                                  lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                                   lblStep2.Font = lblStep1.Font
                                   lblStep3.Font = lblStep1.Font
                               End Sub)
@@ -317,7 +317,7 @@ Public Class frmAccessSetup
                     Me.Invoke(Sub()
                                   lblTitolo.Text = lblStep4.Text
                                   lblDescrizioneStep.Text = My.MySettings.Default.VERIFICHE_ACCESS
-                                  lblStep1.Font = New Font("Verdana", 9.75, FontStyle.Bold)
+                                  lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                                   lblStep2.Font = lblStep1.Font
                                   lblStep3.Font = lblStep1.Font
                                   lblStep4.Font = lblStep1.Font
@@ -327,7 +327,7 @@ Public Class frmAccessSetup
                     Me.Invoke(Sub()
                                   lblTitolo.Text = lblStep5.Text
                                   lblDescrizioneStep.Text = My.MySettings.Default.VERIFICHE_ACCESS
-                                  lblStep1.Font = New Font("Verdana", 9.75, FontStyle.Bold)
+                                  lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                                   lblStep2.Font = lblStep1.Font
                                   lblStep3.Font = lblStep1.Font
                                   lblStep4.Font = lblStep1.Font
@@ -338,7 +338,7 @@ Public Class frmAccessSetup
                     Me.Invoke(Sub()
                                   lblTitolo.Text = lblStep6.Text
                                   lblDescrizioneStep.Text = My.MySettings.Default.VERIFICHE_ACCESS
-                                  lblStep1.Font = New Font("Verdana", 9.75, FontStyle.Bold)
+                                  lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                                   lblStep2.Font = lblStep1.Font
                                   lblStep3.Font = lblStep1.Font
                                   lblStep4.Font = lblStep1.Font
@@ -350,7 +350,7 @@ Public Class frmAccessSetup
                     Me.Invoke(Sub()
                                   lblTitolo.Text = lblStep7.Text
                                   lblDescrizioneStep.Text = My.MySettings.Default.VERIFICHE_ACCESS
-                                  lblStep1.Font = New Font("Verdana", 9.75, FontStyle.Bold)
+                                  lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                                   lblStep2.Font = lblStep1.Font
                                   lblStep3.Font = lblStep1.Font
                                   lblStep4.Font = lblStep1.Font
@@ -367,7 +367,7 @@ Public Class frmAccessSetup
                                   GlobalSingleton.Instance.UserConfermaSetupGb = True
                                   lblTitolo.Text = lblStep11.Text
                                   lblDescrizioneStep.Text = My.MySettings.Default.AVVIO_INSTALLAZIONE_GB_ACCESS
-                                  lblStep1.Font = New Font("Verdana", 9.75, FontStyle.Bold)
+                                  lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                                   lblStep2.Font = lblStep1.Font
                                   lblStep3.Font = lblStep1.Font
                                   lblStep4.Font = lblStep1.Font
@@ -386,7 +386,7 @@ Public Class frmAccessSetup
                     Me.Invoke(Sub()
                                   lblTitolo.Text = lblStep11.Text
                                   lblDescrizioneStep.Text = My.MySettings.Default.AVVIO_INSTALLAZIONE_GB_ACCESS
-                                  lblStep1.Font = New Font("Verdana", 9.75, FontStyle.Bold)
+                                  lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                                   lblStep2.Font = lblStep1.Font
                                   lblStep3.Font = lblStep1.Font
                                   lblStep4.Font = lblStep1.Font
@@ -500,7 +500,7 @@ Public Class frmAccessSetup
                 Else
 
                     ' GB is already installed, so the wizard only reports the install path.
-                    MsgBox("Applicazione già installata nel percorso" & Environment.NewLine & GlobalSingleton.Instance.PathGbExe, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "GalmeTor.GBsetup2.0")
+                    MsgBox("Applicazione già installata nel percorso" & Environment.NewLine & GlobalSingleton.Instance.PathGbExe, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, Costanti.G_TITOLO)
 
                 End If
 
@@ -568,7 +568,7 @@ Public Class frmAccessSetup
                 builder.AppendLine("Attenzione!")
                 builder.AppendLine("Setup GB non completato correttamente, alcuni file non sono stati estratti correttamente.")
                 builder.Append("Non è possibile eseguire il GB.")
-                MessageBox.Show(Me, builder.ToString, "GalmeTor.GBsetup2.0", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(Me, builder.ToString, Costanti.G_TITOLO, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
             End If
 
@@ -651,10 +651,10 @@ Public Class frmAccessSetup
                 'imposto la barra in modo stabilita
                 Me.PBSplash.Style = ProgressBarStyle.Blocks
 
-                Me.PBSplash.Maximum = 100
+                Me.PBSplash.Maximum = Costanti.G_MAX_PROGRESS_BAR
 
-                If progress > 100 Then
-                    progress = 100
+                If progress > Costanti.G_MAX_PROGRESS_BAR Then
+                    progress = Costanti.G_MAX_PROGRESS_BAR
                 End If
 
                 Me.PBSplash.Value = progress
@@ -715,7 +715,7 @@ Public Class frmAccessSetup
             PBAvanzamento.Visible = False
             btnReRun.Visible = False
 
-            Me.Text = "GalmeTor.GBsetup2.0 - " & GlobalSingleton.Instance().DesDenominazioneUtente
+            Me.Text = Costanti.G_TITOLO & " - " & GlobalSingleton.Instance().DesDenominazioneUtente
 
             'Gestisco l'aggiornamento dello SplashScreen
             AddHandler G_doInstall.ProgressSetupEvent, AddressOf AggiornaProgressSetup
@@ -786,7 +786,7 @@ Public Class frmAccessSetup
                     builderAccess.AppendLine("Il sistema operativo installato '" & Environment.OSVersion.VersionString & "' non è più supportato." & Environment.NewLine)
                     builderAccess.AppendLine("Contattare il servizio assistenza GalmeTor S.p.A.")
 
-                    MsgBox(builderAccess.ToString, MsgBoxStyle.Critical, "GalmeTor.GBsetup2.0")
+                    MsgBox(builderAccess.ToString, MsgBoxStyle.Critical, Costanti.G_TITOLO)
 
                     Exit Sub
 

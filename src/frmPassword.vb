@@ -7,7 +7,7 @@ Public Class frmPassword
         Try
             If Trim(TextBox1.Text).Length = 0 Then
                 MsgBox("Password utente obligatoria." + vbNewLine + _
-                      "Per proseguire è necessario specificare la password dell'utente.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "GalmeTor.GBsetup2.0")
+                      "Per proseguire è necessario specificare la password dell'utente.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, Costanti.G_TITOLO)
                 Exit Sub
             End If
 

@@ -28,12 +28,12 @@ Public Class frmProgressBarDinamica
                 Me.progressBarDinamico.Style = ProgressBarStyle.Marquee
             Else
                 Me.progressBarDinamico.Style = ProgressBarStyle.Blocks
-                Me.progressBarDinamico.Maximum = 100
+                Me.progressBarDinamico.Maximum = Costanti.G_MAX_PROGRESS_BAR
 
                 ' Above 100 is capped, so 150 shows full; negative values are not, and Value
                 ' rejects them.
-                If progress > 100 Then
-                    progress = 100
+                If progress > Costanti.G_MAX_PROGRESS_BAR Then
+                    progress = Costanti.G_MAX_PROGRESS_BAR
                 End If
 
                 Me.progressBarDinamico.Value = progress

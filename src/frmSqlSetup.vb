@@ -27,7 +27,7 @@ Public Class frmSqlSetup
         Try
             PBAvanzamento.Visible = False
             btnReRun.Visible = False
-            Me.Text = "GalmeTor.GBsetup2.0 - " + GlobalSingleton.Instance.DesDenominazioneUtente
+            Me.Text = Costanti.G_TITOLO + " - " + GlobalSingleton.Instance.DesDenominazioneUtente
             AddHandler ModMain.G_doInstall.ProgressSetupEvent, AddressOf AggiornaProgressSetup
             AddHandler ModMain.G_doInstall.SetupTerminatoEvent, AddressOf SetupTerminato
             AddHandler ModMain.G_doInstall.SetupGBTerminatoEvent, AddressOf SetupGBTerminato
@@ -93,7 +93,7 @@ Public Class frmSqlSetup
             btnOk.Text = "Installa"
             ' SqlInstall.log in the download folder marks an earlier run, so the button offers to
             ' resume. PathDownloads is joined without a separator and must end with one.
-            If My.Computer.FileSystem.FileExists(GlobalSingleton.Instance.PathDownloads + "SqlInstall.log") Then
+            If My.Computer.FileSystem.FileExists(GlobalSingleton.Instance.PathDownloads + Costanti.G_NOMEFILELOG_SqlInstall) Then
                 btnOk.Text = "Riprendi"
             End If
         Catch ex As Exception
@@ -122,10 +122,10 @@ Public Class frmSqlSetup
             UpdateClose()
             System.Windows.Forms.Application.DoEvents()
             If arg.DatiEventArgs.EsitoStep = Costanti.EnumEsitoOperazione.KO Then
-                MsgBox("SSMS non installato." & vbCrLf & "Visualizzare il log per dettagli.", MsgBoxStyle.Critical, "GalmeTor.GBsetup2.0")
+                MsgBox("SSMS non installato." & vbCrLf & "Visualizzare il log per dettagli.", MsgBoxStyle.Critical, Costanti.G_TITOLO)
                 LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " --> EXIT Esito KO")
             Else
-                MsgBox("SSMS installato.", MsgBoxStyle.Information, "GalmeTor.GBsetup2.0")
+                MsgBox("SSMS installato.", MsgBoxStyle.Information, Costanti.G_TITOLO)
                 LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " --> EXIT Esito OK")
             End If
         Catch ex As Exception
@@ -152,7 +152,7 @@ Public Class frmSqlSetup
                 stb.AppendLine("Attenzione!")
                 stb.AppendLine("Setup GB non completato correttamente, alcuni file non sono stati estratti correttamente.")
                 stb.Append("Non è possibile eseguire il GB.")
-                MessageBox.Show(Me, stb.ToString, "GalmeTor.GBsetup2.0", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(Me, stb.ToString, Costanti.G_TITOLO, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
             ' The state must be reset before the closing handler runs, or it would refuse to
             ' close.
@@ -178,7 +178,7 @@ Public Class frmSqlSetup
                            btnVisLog.Enabled = True
                            btnReRun.Enabled = True
                        End Sub)
-                MsgBox("MS SQL Server non installato." & vbCrLf & "Visualizzare il log per dettagli oppure cliccare su 'Re-run Step'.", MsgBoxStyle.Critical, "GalmeTor.GBsetup2.0")
+                MsgBox("MS SQL Server non installato." & vbCrLf & "Visualizzare il log per dettagli oppure cliccare su 'Re-run Step'.", MsgBoxStyle.Critical, Costanti.G_TITOLO)
                 LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " --> EXIT Esito KO")
             Else
                 ' With the firewall off, the firewall step gets a warning icon and the rule is
@@ -186,7 +186,7 @@ Public Class frmSqlSetup
                 If ModMain.WindowsFirewallAttivo = False Then
                     LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " --> Windows Firewall disattivato")
                     ModMain.SetImageToPBox(PcBStep10, Costanti.EnumEsitoOperazione.WARING)
-                    MsgBox("Windows Firewall non è attivo la regola di esclusione MS SQL Server 2014 Express dovrà essere fatta manualmente", MsgBoxStyle.Information, "GalmeTor.GBsetup2.0")
+                    MsgBox("Windows Firewall non è attivo la regola di esclusione MS SQL Server 2014 Express dovrà essere fatta manualmente", MsgBoxStyle.Information, Costanti.G_TITOLO)
                 Else
                     LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " --> Windows Firewall attivato")
                 End If
@@ -204,7 +204,7 @@ Public Class frmSqlSetup
                     ' tool exists under PathGbExe, which must end with a separator.
                     If File.Exists(GlobalSingleton.Instance.PathGbExe + "Prog\UpgradeToSql\GalmeTor.UpgradeToSql.exe") Then
                         Dim response As MsgBoxResult
-                        response = MsgBox("MS SQL Server installato." + Environment.NewLine + Environment.NewLine + "Eseguire la procedura di conversione degli archivi adesso?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "GalmeTor.GBsetup2.0")
+                        response = MsgBox("MS SQL Server installato." + Environment.NewLine + Environment.NewLine + "Eseguire la procedura di conversione degli archivi adesso?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, Costanti.G_TITOLO)
                         If response = MsgBoxResult.Yes Then
                             Dim argumetns As New System.Text.StringBuilder
                             ' The arguments are comma-separated: path, fixed user "administrator",
@@ -230,7 +230,7 @@ Public Class frmSqlSetup
                             LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " --> MS SQL Server installato.Procedura di conversione archivi non avviata dall'utente. EXIT Esito OK")
                         End If
                     Else
-                        MsgBox("MS SQL Server installato.", MsgBoxStyle.Information, "GalmeTor.GBsetup2.0")
+                        MsgBox("MS SQL Server installato.", MsgBoxStyle.Information, Costanti.G_TITOLO)
                         LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " --> EXIT Esito OK")
                     End If
 
@@ -346,7 +346,7 @@ Public Class frmSqlSetup
                     If esitoStep = Costanti.EnumEsitoOperazione.KO And GlobalSingleton.Instance.EsitiStep.ContainsKey(Costanti.EnumStepInstallazione.INIZIO_INSTALLAZIONE_SQL_SERVER) Then
                         strErrore.AppendLine("Attenzione!")
                         strErrore.AppendLine("Installazione SQL SERVER 2014 non completata. Contattare il Servizio Assistenza")
-                        MessageBox.Show(Me, strErrore.ToString, "GalmeTor.GBsetup2.0", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        MessageBox.Show(Me, strErrore.ToString, Costanti.G_TITOLO, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
 
                 Case Costanti.EnumStepInstallazione.SET_DEFAULT_LANGUAGE_SA
@@ -478,7 +478,7 @@ Public Class frmSqlSetup
                 Invoke(Sub()
                            lblTitolo.Text = lblStep1.Text
                            lblDescrizioneStep.Text = My.Settings.TIPO_INSTALLAZIONE
-                           lblStep1.Font = New Font("Verdana", 9.75!, FontStyle.Bold)
+                           lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                        End Sub)
 
             ElseIf nrStep = Costanti.EnumStepInstallazione.DOWNLOAD_FILES Then
@@ -489,7 +489,7 @@ Public Class frmSqlSetup
                 Invoke(Sub()
                            lblTitolo.Text = lblStep2.Text
                            lblDescrizioneStep.Text = My.Settings.DOWNLOAD_FILES
-                           lblStep1.Font = New Font("Verdana", 9.75!, FontStyle.Bold)
+                           lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                            lblStep2.Font = lblStep1.Font
                        End Sub)
 
@@ -498,7 +498,7 @@ Public Class frmSqlSetup
                 Invoke(Sub()
                            lblTitolo.Text = lblStep3.Text
                            lblDescrizioneStep.Text = My.Settings.VERIFICHE
-                           lblStep1.Font = New Font("Verdana", 9.75!, FontStyle.Bold)
+                           lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                            lblStep2.Font = lblStep1.Font
                            lblStep3.Font = lblStep1.Font
                        End Sub)
@@ -508,7 +508,7 @@ Public Class frmSqlSetup
                 Invoke(Sub()
                            lblTitolo.Text = lblStep4.Text
                            lblDescrizioneStep.Text = My.Settings.VERIFICHE
-                           lblStep1.Font = New Font("Verdana", 9.75!, FontStyle.Bold)
+                           lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                            lblStep2.Font = lblStep1.Font
                            lblStep3.Font = lblStep1.Font
                            lblStep4.Font = lblStep1.Font
@@ -520,7 +520,7 @@ Public Class frmSqlSetup
                 Invoke(Sub()
                            lblTitolo.Text = lblStep5.Text
                            lblDescrizioneStep.Text = My.Settings.VERIFICHE
-                           lblStep1.Font = New Font("Verdana", 9.75!, FontStyle.Bold)
+                           lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                            lblStep2.Font = lblStep1.Font
                            lblStep3.Font = lblStep1.Font
                            lblStep4.Font = lblStep1.Font
@@ -533,7 +533,7 @@ Public Class frmSqlSetup
                 Invoke(Sub()
                            lblTitolo.Text = lblStep6.Text
                            lblDescrizioneStep.Text = My.Settings.VERIFICHE
-                           lblStep1.Font = New Font("Verdana", 9.75!, FontStyle.Bold)
+                           lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                            lblStep2.Font = lblStep1.Font
                            lblStep3.Font = lblStep1.Font
                            lblStep4.Font = lblStep1.Font
@@ -547,7 +547,7 @@ Public Class frmSqlSetup
                 Invoke(Sub()
                            lblTitolo.Text = lblStep7.Text
                            lblDescrizioneStep.Text = My.Settings.VERIFICHE
-                           lblStep1.Font = New Font("Verdana", 9.75!, FontStyle.Bold)
+                           lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                            lblStep2.Font = lblStep1.Font
                            lblStep3.Font = lblStep1.Font
                            lblStep4.Font = lblStep1.Font
@@ -563,7 +563,7 @@ Public Class frmSqlSetup
                 Invoke(Sub()
                            lblTitolo.Text = lblStep8.Text
                            lblDescrizioneStep.Text = My.Settings.INIZIO_INSTALLAZIONE_SQL_SERVER
-                           lblStep1.Font = New Font("Verdana", 9.75!, FontStyle.Bold)
+                           lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                            lblStep2.Font = lblStep1.Font
                            lblStep3.Font = lblStep1.Font
                            lblStep4.Font = lblStep1.Font
@@ -579,7 +579,7 @@ Public Class frmSqlSetup
                 Invoke(Sub()
                            lblTitolo.Text = lblStep9.Text
                            lblDescrizioneStep.Text = My.Settings.SET_DEFAULT_LANGUAGE_SA
-                           lblStep1.Font = New Font("Verdana", 9.75!, FontStyle.Bold)
+                           lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                            lblStep2.Font = lblStep1.Font
                            lblStep3.Font = lblStep1.Font
                            lblStep4.Font = lblStep1.Font
@@ -596,7 +596,7 @@ Public Class frmSqlSetup
                 Invoke(Sub()
                            lblTitolo.Text = lblStep10.Text
                            lblDescrizioneStep.Text = My.Settings.SET_REGOLA_FIREWALL
-                           lblStep1.Font = New Font("Verdana", 9.75!, FontStyle.Bold)
+                           lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                            lblStep2.Font = lblStep1.Font
                            lblStep3.Font = lblStep1.Font
                            lblStep4.Font = lblStep1.Font
@@ -617,7 +617,7 @@ Public Class frmSqlSetup
                            GlobalSingleton.Instance.UserConfermaSetupGb = True
                            lblTitolo.Text = lblStep11.Text
                            lblDescrizioneStep.Text = My.Settings.AVVIO_INSTALLAZIONE_GB
-                           lblStep1.Font = New Font("Verdana", 9.75!, FontStyle.Bold)
+                           lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                            lblStep2.Font = lblStep1.Font
                            lblStep3.Font = lblStep1.Font
                            lblStep4.Font = lblStep1.Font
@@ -639,7 +639,7 @@ Public Class frmSqlSetup
                 Invoke(Sub()
                            lblTitolo.Text = lblStep11.Text
                            lblDescrizioneStep.Text = My.Settings.AVVIO_INSTALLAZIONE_GB
-                           lblStep1.Font = New Font("Verdana", 9.75!, FontStyle.Bold)
+                           lblStep1.Font = New Font(Costanti.G_FONT, Costanti.G_FONT_SIZE, FontStyle.Bold)
                            lblStep2.Font = lblStep1.Font
                            lblStep3.Font = lblStep1.Font
                            lblStep4.Font = lblStep1.Font
@@ -695,7 +695,7 @@ Public Class frmSqlSetup
                     strErrore.AppendLine("Attenzione" + Environment.NewLine)
                     strErrore.AppendLine("Il sistema operativo installato '" + Environment.OSVersion.VersionString + "' non è più supportato." + Environment.NewLine)
                     strErrore.AppendLine("Contattare il servizio assistenza GalmeTor S.p.A.")
-                    MsgBox(strErrore.ToString, MsgBoxStyle.Critical, "GalmeTor.GBsetup2.0")
+                    MsgBox(strErrore.ToString, MsgBoxStyle.Critical, Costanti.G_TITOLO)
                     Exit Sub
                 End If
             End If
@@ -705,11 +705,11 @@ Public Class frmSqlSetup
                 strErrore.AppendLine("Attenzione" + Environment.NewLine)
                 strErrore.AppendLine("L'utente '" + Environment.UserName + "' ed il nome del server '" + Environment.MachineName + "' coincidono" + Environment.NewLine)
                 strErrore.AppendLine("Per procedere con l'installazione di MS SQL Server 2014 Express è necessario modificare il nome del server")
-                MsgBox(strErrore.ToString, MsgBoxStyle.Critical, "GalmeTor.GBsetup2.0")
+                MsgBox(strErrore.ToString, MsgBoxStyle.Critical, Costanti.G_TITOLO)
                 Exit Sub
             End If
 
-            result = MsgBox(My.Resources.MSG_VERIFICA_AGGIORNAMENTI_DA_INSTALLARE, MsgBoxStyle.OkCancel, "GalmeTor.GBsetup2.0")
+            result = MsgBox(My.Resources.MSG_VERIFICA_AGGIORNAMENTI_DA_INSTALLARE, MsgBoxStyle.OkCancel, Costanti.G_TITOLO)
             If result = MsgBoxResult.Cancel Then
                 LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " --> INSTALLAZIONE INTERROTTA PER PRESENZA DI AGGIORNAMENTI IN SOSPESO")
                 Exit Sub
@@ -724,11 +724,11 @@ Public Class frmSqlSetup
                 ' anything is changed.
                 If ret = DialogResult.OK Or ret = DialogResult.Yes Then
                     GlobalSingleton.Instance.NomeInstanzaSqlToCreate = strNomeInstanza
-                    If MsgBox(String.Format("Sarà creata l'instanza {0}." + Environment.NewLine + Environment.NewLine + "Proseguire con l'installazione?", GlobalSingleton.Instance.NomeInstanzaSqlToCreate), MsgBoxStyle.YesNo, "GalmeTor.GBsetup2.0") = MsgBoxResult.No Then
+                    If MsgBox(String.Format("Sarà creata l'instanza {0}." + Environment.NewLine + Environment.NewLine + "Proseguire con l'installazione?", GlobalSingleton.Instance.NomeInstanzaSqlToCreate), MsgBoxStyle.YesNo, Costanti.G_TITOLO) = MsgBoxResult.No Then
                         Exit Sub
                     End If
                 Else
-                    MsgBox("Installazione interrotta dall'utente", MsgBoxStyle.Critical, "GalmeTor.GBsetup2.0")
+                    MsgBox("Installazione interrotta dall'utente", MsgBoxStyle.Critical, Costanti.G_TITOLO)
                     LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " INSTALLAZIONE INTERROTTA DALL'UTENTE ")
                     Exit Sub
                 End If
@@ -818,11 +818,11 @@ Public Class frmSqlSetup
                 ' treated as a resume. The full btnOk_Click flow then runs again, prompts
                 ' included.
                 LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " --> EXE SQL non trovato cancello il file SqlInstall.log ")
-                If My.Computer.FileSystem.FileExists(GlobalSingleton.Instance.PathDownloads + "SqlInstall.log") Then
-                    My.Computer.FileSystem.DeleteFile(GlobalSingleton.Instance.PathDownloads + "SqlInstall.log")
+                If My.Computer.FileSystem.FileExists(GlobalSingleton.Instance.PathDownloads + Costanti.G_NOMEFILELOG_SqlInstall) Then
+                    My.Computer.FileSystem.DeleteFile(GlobalSingleton.Instance.PathDownloads + Costanti.G_NOMEFILELOG_SqlInstall)
                 End If
-                If My.Computer.FileSystem.FileExists(GlobalSingleton.Instance.PathDownloads + "SSMSInstall.log") Then
-                    My.Computer.FileSystem.DeleteFile(GlobalSingleton.Instance.PathDownloads + "SSMSInstall.log")
+                If My.Computer.FileSystem.FileExists(GlobalSingleton.Instance.PathDownloads + Costanti.G_NOMEFILELOG_SSMSInstall) Then
+                    My.Computer.FileSystem.DeleteFile(GlobalSingleton.Instance.PathDownloads + Costanti.G_NOMEFILELOG_SSMSInstall)
                 End If
                 btnOk_Click(sender, e)
 
@@ -874,9 +874,9 @@ Public Class frmSqlSetup
                 PBSplash.Style = ProgressBarStyle.Marquee
             Else
                 PBSplash.Style = ProgressBarStyle.Blocks
-                PBSplash.Maximum = 100
-                If progress > 100 Then
-                    progress = 100
+                PBSplash.Maximum = Costanti.G_MAX_PROGRESS_BAR
+                If progress > Costanti.G_MAX_PROGRESS_BAR Then
+                    progress = Costanti.G_MAX_PROGRESS_BAR
                 End If
                 PBSplash.Value = progress
 
@@ -894,16 +894,16 @@ Public Class frmSqlSetup
             strAction.AppendLine("Attenzione!")
             strAction.AppendLine("Procedere con la rimozione dell'instanza " + GlobalSingleton.Instance.NomeInstanzaSqlToCreate + "?")
             ' The default button is No, so pressing Enter does not remove the instance.
-            If MessageBox.Show(Me, strAction.ToString, "GalmeTor.GBsetup2.0", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
+            If MessageBox.Show(Me, strAction.ToString, Costanti.G_TITOLO, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) = DialogResult.Yes Then
                 ' Uninstall needs the SQL Express setup executable in the download folder. Without
                 ' it the operation stops here.
-                If Not My.Computer.FileSystem.FileExists(Path.Combine(GlobalSingleton.Instance.PathDownloads, "SQLEXPR_2014_x86_ENU_SP2.exe")) Then
+                If Not My.Computer.FileSystem.FileExists(Path.Combine(GlobalSingleton.Instance.PathDownloads, Costanti.G_EXE_SQL_INSTALLAZIONE)) Then
                     strAction.Length = 0
                     strAction.AppendLine("Attenzione!")
-                    strAction.AppendFormat("File {0} necessario per la rimozione dell'instanza non presente nella path ", "SQLEXPR_2014_x86_ENU_SP2.exe")
+                    strAction.AppendFormat("File {0} necessario per la rimozione dell'instanza non presente nella path ", Costanti.G_EXE_SQL_INSTALLAZIONE)
                     strAction.AppendLine(GlobalSingleton.Instance.PathDownloads)
                     strAction.Append("Rimozione instanza interrotta")
-                    MessageBox.Show(Me, strAction.ToString, "GalmeTor.GBsetup2.0", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    MessageBox.Show(Me, strAction.ToString, Costanti.G_TITOLO, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     ' Exit Sub skips the re-enable at the end of the method, so the panels are
                     ' re-enabled here explicitly.
                     PanelDX.Enabled = True
@@ -922,11 +922,11 @@ Public Class frmSqlSetup
                 strAction.Append(" /ACTION=UnInstall")
                 strAction.Append(" /FEATURES=SQLENGINE")
                 psiUnInstall.WorkingDirectory = GlobalSingleton.Instance.PathDownloads
-                psiUnInstall.FileName = "SQLEXPR_2014_x86_ENU_SP2.exe"
+                psiUnInstall.FileName = Costanti.G_EXE_SQL_INSTALLAZIONE
                 psiUnInstall.Arguments = strAction.ToString
                 LogService.INSTANCE.Debug(ModMain.GetCurrentMethod + " WorkingDirectory -->" + GlobalSingleton.Instance.PathDownloads)
-                LogService.INSTANCE.Debug(ModMain.GetCurrentMethod + " FileName -->SQLEXPR_2014_x86_ENU_SP2.exe")
-                LogService.INSTANCE.Debug(ModMain.GetCurrentMethod + " Arguments -->" + strAction.ToString.Replace("<SQL_PASSWORD>", "######"))
+                LogService.INSTANCE.Debug(ModMain.GetCurrentMethod + " FileName -->" + Costanti.G_EXE_SQL_INSTALLAZIONE)
+                LogService.INSTANCE.Debug(ModMain.GetCurrentMethod + " Arguments -->" + strAction.ToString.Replace(Costanti.G_SQLPWD, "######"))
                 pro.StartInfo = psiUnInstall
                 pro.Start()
                 ' This polls every 1.5 s with DoEvents so the form keeps repainting. The panels
@@ -942,7 +942,7 @@ Public Class frmSqlSetup
                 Else
                     strAction.AppendFormat("Instanza {0} non rimossa.", GlobalSingleton.Instance.NomeInstanzaSqlToCreate)
                 End If
-                MessageBox.Show(Me, strAction.ToString, "GalmeTor.GBsetup2.0", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show(Me, strAction.ToString, Costanti.G_TITOLO, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
 
             LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " --> EXIT")
