@@ -8,7 +8,6 @@ Public Class DownloadFiles
     Public Event UpdateProgress(ByVal e As Int64)
     Public Event SplashFormEvent As SplashFormEventHandler
 
-    Private webClient As WebClient
     Private sw As Stopwatch = New Stopwatch()
     Private _DownloadsCompleted As Boolean = False
     Private _NomeFileInDownloading As String = ""
@@ -250,11 +249,11 @@ Public Class DownloadFiles
 
                         _DownloadsCompleted = False
                         args.DatiEventArgs.Reset(Costanti.EnumStepInstallazione.DOWNLOAD_FILES)
-                        args.DatiEventArgs.UpdateInfo = String.Format("Download seconda volta del file {0} in corso. ({1}/{2})", item.Key.ToString(), i, NumFilesToDwnload)
+                        args.DatiEventArgs.UpdateInfo = String.Format("Download seconda volta del file {0} in corso. ({1}/{2})", item.Key, i, NumFilesToDwnload)
 
                         RaiseEvent SplashFormEvent(args)
 
-                        _NomeFileInDownloading = item.Key.ToString()
+                        _NomeFileInDownloading = item.Key
 
                         DownloadFile(item.Value.UrlFile, item.Value.PathToSave)
 
@@ -263,7 +262,7 @@ Public Class DownloadFiles
                         Loop Until _DownloadsCompleted
 
                     Catch ex As Exception
-                        LogService.INSTANCE.Debug(GetCurrentMethod() + " --> ERRORE durante secondo download file '" & item.Key.ToString & "' -> " & ex.Message & " " & ex.StackTrace)
+                        LogService.INSTANCE.Debug(GetCurrentMethod() + " --> ERRORE durante secondo download file '" & item.Key & "' -> " & ex.Message & " " & ex.StackTrace)
                     End Try
 
                 End If

@@ -25,7 +25,6 @@ Public Class GlobalSingleton
     Private _licenza As String = ""
     Private _licenzaPassWord As String = ""
 
-    Private _isUtenteSceltoInstallazioneSql As Boolean = False
     Private _isLicenzaValida As Boolean = False
     Private _isLicenzaAbilitataInstallazioneDataBaseSqlServer As Boolean = False
 

@@ -15,8 +15,6 @@ Public Class Program
     <STAThread> _
     Public Shared Sub Main()
 
-        Dim chiusuraForzataInstallazione As Boolean = False
-
         Dim parmsString As String = String.Empty
 
         Dim spGb() As String
@@ -52,7 +50,7 @@ Public Class Program
                 ' My.Application.CommandLineArgs omits the executable. The arguments are joined
                 ' with spaces and then split on ";", so a parameter may contain spaces.
                 For i As Integer = 0 To My.Application.CommandLineArgs.Count - 1
-                    parmsString += My.Application.CommandLineArgs.Item(i).ToString() & " "
+                    parmsString += My.Application.CommandLineArgs.Item(i) & " "
                 Next i
                 spGb = Strings.Split(parmsString, ";")
             End If
@@ -60,7 +58,7 @@ Public Class Program
         ' spGb stays Nothing when no parameters were passed.
         If Not IsNothing(spGb) Then
             For i As Integer = LBound(spGb) To UBound(spGb)
-                LogService.INSTANCE.Debug("Parms:" & CStr(i) & " -->" & spGb(i).ToString())
+                LogService.INSTANCE.Debug("Parms:" & CStr(i) & " -->" & spGb(i))
             Next
         End If
 

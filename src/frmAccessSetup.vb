@@ -97,8 +97,6 @@ Public Class frmAccessSetup
     ''' </summary>
     Private Sub PaintForm(ByVal esitoStep As Costanti.EnumEsitoOperazione)
 
-        Dim builder As New StringBuilder
-
         Try
 
 
@@ -757,8 +755,6 @@ Public Class frmAccessSetup
     ''' </summary>
     Private Sub btnOk_Click(sender As System.Object, e As System.EventArgs) Handles btnOk.Click
 
-        'Controllo il tipo di seleziona flag
-        Dim tipoinstallazione As String = ""
         Dim builderAccess As New StringBuilder
 
         Try

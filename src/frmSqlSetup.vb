@@ -675,7 +675,6 @@ Public Class frmSqlSetup
     End Sub
 
     Private Sub btnOk_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOk.Click
-        Dim username As String = ""
         Dim strErrore As New System.Text.StringBuilder()
         Dim result As MsgBoxResult
         Dim argSetup As GbEventArgs
