@@ -1,9 +1,6 @@
 Imports ADODB
 Imports System.IO
-Imports GalmeTor.GbUtility.EnumUtility
-Imports GalmeTor.GBAssemblyLoader
 Imports System.Threading
-Imports GalmeTor.TorreZa.Resources
 
 Public Class frmSqlSetup
     Private _response As InstallResponse
