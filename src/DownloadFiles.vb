@@ -5,7 +5,7 @@ Public Class DownloadFiles
 
     Public Delegate Sub SplashFormEventHandler(ByVal e As GbEventArgs)
 
-    Public Event UpdateProgress(ByVal e As Int64)
+    Public Event UpdateProgress(ByVal e As Integer)
     Public Event SplashFormEvent As SplashFormEventHandler
 
     Private sw As Stopwatch = New Stopwatch()
