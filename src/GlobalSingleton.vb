@@ -55,8 +55,8 @@ Public Class GlobalSingleton
         Get
             Return _stepInstallazione
         End Get
-        Set(ByVal conn As Costanti.EnumStepInstallazione)
-            _stepInstallazione = conn
+        Set(ByVal value As Costanti.EnumStepInstallazione)
+            _stepInstallazione = value
         End Set
     End Property
 
@@ -64,16 +64,16 @@ Public Class GlobalSingleton
         Get
             Return _installaSSMS
         End Get
-        Set(ByVal conn As Boolean)
-            _installaSSMS = conn
+        Set(ByVal value As Boolean)
+            _installaSSMS = value
         End Set
     End Property
     Public Property PathDownloads() As String
         Get
             Return _pathDownloads
         End Get
-        Set(ByVal conn As String)
-            _pathDownloads = conn
+        Set(ByVal value As String)
+            _pathDownloads = value
         End Set
     End Property
 
@@ -81,8 +81,8 @@ Public Class GlobalSingleton
         Get
             Return _esitiStep
         End Get
-        Set(ByVal conn As Dictionary(Of Costanti.EnumStepInstallazione, Costanti.EnumEsitoOperazione))
-            _esitiStep = conn
+        Set(ByVal value As Dictionary(Of Costanti.EnumStepInstallazione, Costanti.EnumEsitoOperazione))
+            _esitiStep = value
         End Set
     End Property
 
@@ -90,8 +90,8 @@ Public Class GlobalSingleton
         Get
             Return _controlloInCorso
         End Get
-        Set(ByVal conn As Boolean)
-            _controlloInCorso = conn
+        Set(ByVal value As Boolean)
+            _controlloInCorso = value
         End Set
     End Property
 
@@ -99,8 +99,8 @@ Public Class GlobalSingleton
         Get
             Return _userConfermaSetupGb
         End Get
-        Set(ByVal conn As Boolean)
-            _userConfermaSetupGb = conn
+        Set(ByVal value As Boolean)
+            _userConfermaSetupGb = value
         End Set
     End Property
 
@@ -108,8 +108,8 @@ Public Class GlobalSingleton
         Get
             Return _nomeUtente
         End Get
-        Set(ByVal conn As String)
-            _nomeUtente = conn
+        Set(ByVal value As String)
+            _nomeUtente = value
         End Set
     End Property
 
@@ -117,8 +117,8 @@ Public Class GlobalSingleton
         Get
             Return _passwordUtente
         End Get
-        Set(ByVal conn As String)
-            _passwordUtente = conn
+        Set(ByVal value As String)
+            _passwordUtente = value
         End Set
     End Property
 
@@ -127,8 +127,8 @@ Public Class GlobalSingleton
         Get
             Return _isGBPresente
         End Get
-        Set(ByVal conn As Boolean)
-            _isGBPresente = conn
+        Set(ByVal value As Boolean)
+            _isGBPresente = value
         End Set
     End Property
 
@@ -136,8 +136,8 @@ Public Class GlobalSingleton
         Get
             Return _pathGb
         End Get
-        Set(ByVal conn As String)
-            _pathGb = GetPathConBarraFinale(conn)
+        Set(ByVal value As String)
+            _pathGb = GetPathConBarraFinale(value)
         End Set
     End Property
 
@@ -146,8 +146,8 @@ Public Class GlobalSingleton
         Get
             Return _filesToDownloads
         End Get
-        Set(ByVal conn As Dictionary(Of String, FileInfoProperties))
-            _filesToDownloads = conn
+        Set(ByVal value As Dictionary(Of String, FileInfoProperties))
+            _filesToDownloads = value
         End Set
     End Property
 
@@ -175,8 +175,8 @@ Public Class GlobalSingleton
                 Return Replace(_licenza, "'", "''")
             End If
         End Get
-        Set(ByVal conn As String)
-            _licenza = conn
+        Set(ByVal value As String)
+            _licenza = value
         End Set
     End Property
 
@@ -188,8 +188,8 @@ Public Class GlobalSingleton
                 Return Replace(_licenzaPassWord, "'", "''")
             End If
         End Get
-        Set(ByVal conn As String)
-            _licenzaPassWord = conn
+        Set(ByVal value As String)
+            _licenzaPassWord = value
         End Set
     End Property
 
@@ -216,8 +216,8 @@ Public Class GlobalSingleton
         Get
             Return _tipoArchiviDaInstallareScelto
         End Get
-        Set(ByVal conn As Costanti.EnumTipoArchiviDaInstallare)
-            _tipoArchiviDaInstallareScelto = conn
+        Set(ByVal value As Costanti.EnumTipoArchiviDaInstallare)
+            _tipoArchiviDaInstallareScelto = value
         End Set
     End Property
 
@@ -230,9 +230,9 @@ Public Class GlobalSingleton
 
         End Get
 
-        Set(ByVal conn As String)
+        Set(ByVal value As String)
 
-            _desDenominazioneUtente = conn
+            _desDenominazioneUtente = value
 
         End Set
 

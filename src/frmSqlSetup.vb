@@ -203,21 +203,21 @@ Public Class frmSqlSetup
                         Dim response As MsgBoxResult
                         response = MsgBox("MS SQL Server installato." + Environment.NewLine + Environment.NewLine + "Eseguire la procedura di conversione degli archivi adesso?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, Costanti.G_TITOLO)
                         If response = MsgBoxResult.Yes Then
-                            Dim argumetns As New System.Text.StringBuilder
+                            Dim argomenti As New System.Text.StringBuilder
                             ' The arguments are comma-separated: path, fixed user "administrator",
                             ' licence, then "N", e.g. "<PathGbExe>,administrator,<Licenza>,N".
-                            argumetns.Append(String.Format("{0}", GlobalSingleton.Instance.PathGbExe))
-                            argumetns.Append(String.Format(",{0}", "administrator"))
-                            argumetns.Append(String.Format(",{0}", GlobalSingleton.Instance.Licenza))
-                            argumetns.Append(String.Format(",N"))
+                            argomenti.Append(String.Format("{0}", GlobalSingleton.Instance.PathGbExe))
+                            argomenti.Append(String.Format(",{0}", "administrator"))
+                            argomenti.Append(String.Format(",{0}", GlobalSingleton.Instance.Licenza))
+                            argomenti.Append(String.Format(",N"))
 
-                            Dim info As New ProcessStartInfo(GlobalSingleton.Instance.PathGbExe + "Prog\UpgradeToSql\GalmeTor.UpgradeToSql.exe", argumetns.ToString)
+                            Dim info As New ProcessStartInfo(GlobalSingleton.Instance.PathGbExe + "Prog\UpgradeToSql\GalmeTor.UpgradeToSql.exe", argomenti.ToString)
                             info.UseShellExecute = True
                             Dim proUpgradeToSql As New Process()
                             proUpgradeToSql.StartInfo = info
                             proUpgradeToSql.EnableRaisingEvents = True
                             proUpgradeToSql.Start()
-                            LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " --> Parametri GalmeTor.UpgradeToSql:" + argumetns.ToString)
+                            LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " --> Parametri GalmeTor.UpgradeToSql:" + argomenti.ToString)
                             LogService.INSTANCE.Info(ModMain.GetCurrentMethod + " --> MS SQL Server installato.Procedura di conversione archivi Avviata dall'utente. EXIT OK")
                             ' The setup does not wait for the conversion. It pauses 2 s and then
                             ' ends its own message loop.
