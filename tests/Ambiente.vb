@@ -82,9 +82,6 @@ Friend Module Ambiente
     End Function
 
     ''' <summary>
-    ''' The text of a message box, Nothing for any other window.
-    ''' </summary>
-    ''' <summary>
     ''' The registry of a Windows machine with the packages the archives need, as README's start
     ''' sets it, and the Run key.
     ''' </summary>
@@ -113,6 +110,9 @@ Friend Module Ambiente
         pulsante.BeginInvoke(New Action(AddressOf pulsante.PerformClick))
     End Sub
 
+    ''' <summary>
+    ''' The text of a message box, Nothing for any other window.
+    ''' </summary>
     Public Function TestoMessaggio(ByVal finestra As Form) As String
         If finestra.GetType().Name <> "MessageBoxForm" Then Return Nothing
         Return CStr(finestra.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(finestra))
