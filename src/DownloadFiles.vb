@@ -170,7 +170,7 @@ Public Class DownloadFiles
             End If
 
             If Ace12SuRegistro() = False Then
-                lsFilesToDownloads.Add(New FileToDownload("AccessDatabaseEngine.exe", "C:\Gb\Servizio\AccessDatabaseEngine.exe", String.Format("http://{0}{1}", "www.download-server.example/Servizio/", "AccessDatabaseEngine.exe")))
+                lsFilesToDownloads.Add(New FileToDownload("AccessDatabaseEngine.exe", GlobalSingleton.Instance.PathFissaServizio & "AccessDatabaseEngine.exe", String.Format("http://{0}{1}", "www.download-server.example/Servizio/", "AccessDatabaseEngine.exe")))
                 NumFilesToDwnload += 1
             End If
 
@@ -178,9 +178,9 @@ Public Class DownloadFiles
             If IsArchiviSqlServer Then
                 If SqlncliSuRegistro() = False Then
                     If Environment.Is64BitOperatingSystem Then
-                        lsFilesToDownloads.Add(New FileToDownload("sqlncli_x64.msi", "C:\Gb\Servizio\sqlncli.msi", String.Format("http://{0}{1}", "www.download-server.example/Servizio/", "InstallazioneSQLServer2014/sqlncli_x64.msi")))
+                        lsFilesToDownloads.Add(New FileToDownload("sqlncli_x64.msi", GlobalSingleton.Instance.PathFissaServizio & "sqlncli.msi", String.Format("http://{0}{1}", "www.download-server.example/Servizio/", "InstallazioneSQLServer2014/sqlncli_x64.msi")))
                     Else
-                        lsFilesToDownloads.Add(New FileToDownload("sqlncli_x86.msi", "C:\Gb\Servizio\sqlncli.msi", String.Format("http://{0}{1}", "www.download-server.example/Servizio/", "InstallazioneSQLServer2014/sqlncli_x86.msi")))
+                        lsFilesToDownloads.Add(New FileToDownload("sqlncli_x86.msi", GlobalSingleton.Instance.PathFissaServizio & "sqlncli.msi", String.Format("http://{0}{1}", "www.download-server.example/Servizio/", "InstallazioneSQLServer2014/sqlncli_x86.msi")))
                     End If
                     NumFilesToDwnload += 1
                 End If
@@ -188,8 +188,8 @@ Public Class DownloadFiles
 
             LogService.INSTANCE.Debug(GetCurrentMethod() + " --> INIZIO")
 
-            If Not My.Computer.FileSystem.DirectoryExists("c:\Gb\Servizio\") Then
-                CreaStrutturaDirectory("c:\Gb\Servizio\")
+            If Not My.Computer.FileSystem.DirectoryExists(GlobalSingleton.Instance.PathFissaServizio) Then
+                CreaStrutturaDirectory(GlobalSingleton.Instance.PathFissaServizio)
             End If
 
             LogService.INSTANCE.Debug(GetCurrentMethod() + " --> N. File downloads:" & lsFilesToDownloads.Count)
