@@ -14,9 +14,7 @@ Module PrimoAvvio
         GlobalSingleton.Instance.TipoArchiviDaInstallareScelto = Costanti.EnumTipoArchiviDaInstallare.Ms_Sql_Server
         GlobalSingleton.Instance.NomeInstanzaSqlToCreate = args(1)
         Dim risposte As New Queue(Of DialogResult)({DialogResult.No, DialogResult.OK})
-        ' Answered after some seconds, as a person reads them: Mono's registry writes its changes
-        ' a few seconds after they are made, and the first run ends right after the answers.
-        Dim timer As New Timer With {.Interval = 4000}
+        Dim timer As New Timer With {.Interval = 150}
         AddHandler timer.Tick, Sub()
                                    For Each finestra As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                        Dim testo As FieldInfo = finestra.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
